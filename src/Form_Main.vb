@@ -518,7 +518,7 @@ Public Class Form_Main
                 nodeslave = treeNodeSlave.Tag
                 treeNodeSlave.Tag = Nothing
 
-                treeView_DevList.Nodes.Remove(treeNodeSlave)
+                treeNodeChannel.Nodes.Remove(treeNodeSlave)
 
                 If nodeslave.form_Slave Is Nothing = False Then
                     nodeslave.form_Slave.Close()

@@ -125,10 +125,17 @@ Public Module zcoma
     ''' <summary>
     ''' lpCallback is subject to the same lifetime rule as LPZCOMA_EVENTCB.
     ''' </summary>
-    Declare Function ZCOMA_SetEventCallback Lib "zcoma" Alias "ZCOMA_SetEventCallback" (ByVal hdChannel As UInteger, ByVal lpCallback As LPZCOMA_EVENTCB, ByRef UserData As Object, ByVal Reserved1 As UInteger, ByVal Reserved2 As UInteger) As UInteger
+    Declare Function ZCOMA_SetEventCallback Lib "zcoma" Alias "ZCOMA_SetEventCallback" (ByVal hdChannel As UInteger, ByVal lpCallback As LPZCOMA_EVENTCB, ByVal UserData As UInteger, ByVal Reserved1 As UInteger, ByVal Reserved2 As UInteger) As UInteger
 
 #End Region
 #Region "/* Error code */"
+    ''' <summary>
+    ''' Every call returns ZCOMA_RC_OK on success and one of the ERR_ codes below otherwise.
+    ''' </summary>
+    Public Enum ZCOMA_RetCode
+        ZCOMA_RC_OK = 0
+    End Enum
+
     ''' <summary>
     ''' Codes &amp;H15 and &amp;H17 have no name here, and ZCOMA_ShowError shows nothing for them.
     ''' </summary>
