@@ -119,7 +119,7 @@ static int can_send(channel *c)
 static void bus(channel *c, uint32_t cob_id, const uint8_t *data, unsigned len)
 {
     unsigned i;
-    fprintf(stderr, "zcoma %u-%u ch%u %03X", c->board->type, 0, c->index, cob_id);
+    fprintf(stderr, "zcoma %u-0 ch%u %03X", c->board->type, c->index, cob_id);
     if (!data)
         fprintf(stderr, " RTR");
     for (i = 0; data && i < len; i++)
@@ -359,22 +359,24 @@ uint32_t ZCOMA_Uninit(uint32_t handle)
     return 0;
 }
 
-uint32_t ZCOMA_StartRoute(uint32_t handle)
+/* Puts the channel on the bus or takes it off. */
+static uint32_t route(uint32_t handle, int on_bus)
 {
     channel *c = find_channel(handle);
     if (!c)
         return ERR_INVALIDHANDLE;
-    c->on_bus = 1;
+    c->on_bus = on_bus;
     return 0;
+}
+
+uint32_t ZCOMA_StartRoute(uint32_t handle)
+{
+    return route(handle, 1);
 }
 
 uint32_t ZCOMA_StopRoute(uint32_t handle)
 {
-    channel *c = find_channel(handle);
-    if (!c)
-        return ERR_INVALIDHANDLE;
-    c->on_bus = 0;
-    return 0;
+    return route(handle, 0);
 }
 
 uint32_t ZCOMA_AddNode(uint32_t handle, const NODECONFIG *config)
