@@ -98,6 +98,13 @@ static board *find_board(uint32_t type, uint32_t index)
     return NULL;
 }
 
+/* The board, where it is open; else NULL. */
+static board *open_board(uint32_t type, uint32_t index)
+{
+    board *b = find_board(type, index);
+    return b && b->opened ? b : NULL;
+}
+
 static uint32_t handle_of(channel *c)
 {
     return 0x100 * (uint32_t)(c->board - boards + 1) + c->index + 1;
@@ -278,8 +285,8 @@ uint32_t ZCOMA_Open(uint32_t type, uint32_t index, uint32_t reserved)
 
 uint32_t ZCOMA_Close(uint32_t type, uint32_t index)
 {
-    board *b = find_board(type, index);
-    if (!b || !b->opened)
+    board *b = open_board(type, index);
+    if (!b)
         return ERR_NOTOPEN;
     uninit(&b->channels[0]);
     uninit(&b->channels[1]);
@@ -289,8 +296,8 @@ uint32_t ZCOMA_Close(uint32_t type, uint32_t index)
 
 uint32_t ZCOMA_ReadBoardInfo(uint32_t type, uint32_t index, BOARDINFO *info)
 {
-    board *b = find_board(type, index);
-    if (!b || !b->opened)
+    board *b = open_board(type, index);
+    if (!b)
         return ERR_NOTOPEN;
     memset(info, 0, sizeof(*info));
     info->hardware = info->firmware = info->master = 0x100;
@@ -300,9 +307,9 @@ uint32_t ZCOMA_ReadBoardInfo(uint32_t type, uint32_t index, BOARDINFO *info)
 
 uint32_t ZCOMA_Start(uint32_t type, uint32_t index)
 {
-    board *b = find_board(type, index);
+    board *b = open_board(type, index);
     unsigned j, id;
-    if (!b || !b->opened)
+    if (!b)
         return ERR_NOTOPEN;
     b->running = b->started = 1;
     for (j = 0; j < 2; j++)
@@ -315,9 +322,9 @@ uint32_t ZCOMA_Start(uint32_t type, uint32_t index)
 /* Slaves guarded by the master lose its guarding and report it with an emergency. */
 uint32_t ZCOMA_Stop(uint32_t type, uint32_t index)
 {
-    board *b = find_board(type, index);
+    board *b = open_board(type, index);
     unsigned j, id;
-    if (!b || !b->opened)
+    if (!b)
         return ERR_NOTOPEN;
     for (j = 0; j < 2; j++) {
         channel *c = &b->channels[j];
@@ -334,9 +341,9 @@ uint32_t ZCOMA_Stop(uint32_t type, uint32_t index)
 uint32_t ZCOMA_Init(uint32_t type, uint32_t index, uint32_t ch, const INITCFG *config, uint32_t *handle)
 {
     static const uint32_t rates[] = { 1000, 800, 500, 250, 125, 100, 50, 20, 10 };
-    board *b = find_board(type, index);
+    board *b = open_board(type, index);
     unsigned i;
-    if (!b || !b->opened)
+    if (!b)
         return ERR_NOTOPEN;
     for (i = 0; i < 9 && rates[i] != config->baudrate; i++)
         ;
