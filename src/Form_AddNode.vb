@@ -9,13 +9,18 @@ Public Class Form_AddNode
     '确定按钮
     Private Sub button_Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles button_Ok.Click
 
-        ' Parse throws on empty, non-numeric or negative text and leaves the dialog open, with
-        ' earlier fields already written.
-        m_NodeConfig.dwNodeID = UInt32.Parse(textBox_NodeId.Text)
+        ' Empty, non-numeric or negative text keeps the dialog open and the settings unchanged.
+        Dim nodeId, guardTime, retryFactor As UInteger
+        If Not (UInt32.TryParse(textBox_NodeId.Text, nodeId) And UInt32.TryParse(textBox_GuardTime.Text, guardTime) _
+                And UInt32.TryParse(textBox_RetryFactor.Text, retryFactor)) Then
+            MessageBox.Show("数据为空或格式不正确", "Error")
+            Return
+        End If
+        m_NodeConfig.dwNodeID = nodeId
         ' The combo item order is the stored mode value, so reordering items changes it.
         m_NodeConfig.dwGuardMode = CUInt(comboBox_GuardMode.SelectedIndex)
-        m_NodeConfig.dwGuardTime = UInt32.Parse(textBox_GuardTime.Text)
-        m_NodeConfig.dwRetryFactor = UInt32.Parse(textBox_RetryFactor.Text)
+        m_NodeConfig.dwGuardTime = guardTime
+        m_NodeConfig.dwRetryFactor = retryFactor
 
         DialogResult = DialogResult.OK
         Close()

@@ -19,8 +19,9 @@ Public Class Form_Channel
     Dim m_ChannelData As zcoma_ex.ChannelData
 
     Private m_Handle As IntPtr
-    Dim m_PdoData As New Queue
-    Dim m_EmData As New Queue
+    ' Synchronized, as the callback may enqueue on the library's thread while the form dequeues.
+    Dim m_PdoData As Queue = Queue.Synchronized(New Queue)
+    Dim m_EmData As Queue = Queue.Synchronized(New Queue)
 
     Private Sub Form_Channel_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Cached so the callback can post to the window without reading the Handle property
@@ -36,10 +37,15 @@ Public Class Form_Channel
 
     Private Sub button_InstallSync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles button_InstallSync.Click
         Dim ret As UInteger
+        Dim syncId, cycleTm As UInteger
 
         ' The sync ID is read as hex without a 0x prefix, so "80" gives 0x80 = 128. The cycle is
-        ' decimal milliseconds. Empty or non-numeric text makes Parse throw before the call.
-        ret = ZCOMA_InstallSYNC(m_ChannelData.hChannel, UInt32.Parse(textBox_SyncId.Text, Globalization.NumberStyles.HexNumber), UInt32.Parse(textBox_CycleTm.Text))
+        ' decimal milliseconds. Empty or non-numeric text is refused before the call.
+        If Not (UInt32.TryParse(textBox_SyncId.Text, Globalization.NumberStyles.HexNumber, Nothing, syncId) And UInt32.TryParse(textBox_CycleTm.Text, cycleTm)) Then
+            MessageBox.Show("数据为空或格式不正确", "Error")
+            Exit Sub
+        End If
+        ret = ZCOMA_InstallSYNC(m_ChannelData.hChannel, syncId, cycleTm)
         If 0 <> ret Then
             zcoma_ex.ZCOMA_ShowError("ZCOMA_InstallSYNC", ret)
         End If
@@ -47,8 +53,13 @@ Public Class Form_Channel
 
     Private Sub button_RemoveSync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles button_RemoveSync.Click
         Dim ret As UInteger
+        Dim syncId As UInteger
         ' Uses the same hex parsing as install, so the same text addresses the same sync frame.
-        ret = ZCOMA_RemoveSYNC(m_ChannelData.hChannel, UInt32.Parse(textBox_SyncId.Text, Globalization.NumberStyles.HexNumber))
+        If Not UInt32.TryParse(textBox_SyncId.Text, Globalization.NumberStyles.HexNumber, Nothing, syncId) Then
+            MessageBox.Show("数据为空或格式不正确", "Error")
+            Exit Sub
+        End If
+        ret = ZCOMA_RemoveSYNC(m_ChannelData.hChannel, syncId)
         If 0 <> ret Then
             zcoma_ex.ZCOMA_ShowError("ZCOMA_RemoveSYNC", ret)
         End If
@@ -112,6 +123,9 @@ Public Class Form_Channel
             ret = ZCOMA_SetEventCallback(m_ChannelData.hChannel, m_Callback, 0, 0, 0)
         Else
             ret = ZCOMA_SetEventCallback(m_ChannelData.hChannel, Nothing, 0, 0, 0)
+        End If
+        If 0 <> ret Then
+            zcoma_ex.ZCOMA_ShowError("ZCOMA_SetEventCallback", ret)
         End If
 
     End Sub

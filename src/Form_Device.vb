@@ -1,6 +1,7 @@
 Partial Public Class Form_Device
     Private Function BytesToString(ByVal buffer() As Byte, ByVal count As Integer) As String
-        Return System.Text.Encoding.ASCII.GetString(buffer)
+        ' The text ends at its first null byte, within count bytes.
+        Return System.Text.Encoding.ASCII.GetString(buffer, 0, count).Split(Chr(0))(0)
     End Function
 
     Private m_DeviceData As zcoma_ex.DeviceData

@@ -354,7 +354,7 @@ Public Class Form_Main
         Dim treeNodeChannel As TreeNode
         Dim treeNodeSlave As TreeNode
         Dim treeNodeSelected As TreeNode = treeView_DevList.SelectedNode
-        treeNode = treeView_DevList.TopNode()
+        treeNode = If(treeView_DevList.Nodes.Count() <> 0, treeView_DevList.Nodes(0), Nothing)
         While Not (treeNode Is Nothing)
             Dim nodedatatype As TreeNodeData_DevType = treeNode.Tag
             If treeNode.Nodes.Count() <> 0 Then

@@ -125,8 +125,8 @@ Public Module zcoma_ex
         Dim data As String
         Dim i As UInteger
         data = ""
-        For i = 0 To length - 1
-            data = data & buffer(i).ToString("x2") & " "
+        For i = 1 To length
+            data = data & buffer(i - 1).ToString("x2") & " "
 
         Next
         Return (data)

@@ -23,6 +23,8 @@ Public Class ChannelTests
     Public Sub SyncResendsPdoUntilRemoved()
         ui.Network()
         PdoLoop()
+        Driver.Find(Of TextBox)(ui.ChannelPage(), "textBox_CycleTm").Text = ""
+        Assert.Equal("数据为空或格式不正确", ui.Click(ui.ChannelPage(), "button_InstallSync"))
         Driver.Find(Of TextBox)(ui.ChannelPage(), "textBox_CycleTm").Text = "50"
         Assert.Null(ui.Click(ui.ChannelPage(), "button_InstallSync"))
         ui.SlavePage(1)

@@ -21,6 +21,10 @@ Public Class DeviceTests
 
     <Fact>
     Public Sub OpenAndCloseBoard()
+        ' Scrolled so that the device is the top row, the tree is still walked from its first type.
+        ui.Tree.Height = 40
+        ui.Tree.ExpandAll()
+        ui.Tree.TopNode = ui.Device()
         Assert.Null(ui.Menu(ui.Device(), "打开"))
         Assert.Equal("Device_0(Opened)", ui.Device().Text)
         Assert.True(ui.DevicePage().Visible)

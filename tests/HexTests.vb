@@ -12,5 +12,6 @@ Public Class HexTests
     <Fact>
     Public Sub BytesToHexStringWritesLowercasePairs()
         Assert.Equal("01 2a ", ZCOMA_BytesToHexString(New Byte() {1, &H2A, 3}, 2))
+        Assert.Equal("", ZCOMA_BytesToHexString(New Byte() {}, 0))
     End Sub
 End Class

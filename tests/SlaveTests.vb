@@ -43,6 +43,15 @@ Public Class SlaveTests
         Assert.Equal("Node_64", ui.Channel().Nodes(0).Text)
         Assert.True(ui.SlavePage().Visible)
         Assert.Equal("ZCOMA_AddNode: ERR_SLAVEEXIST", ui.Menu(ui.Channel(), "添加从站", AddressOf Driver.Ok))
+        Dim shown As String = Nothing
+        ui.Menu(ui.Channel(), "添加从站",
+                Sub(dialog)
+                    Driver.Find(Of TextBox)(dialog, "textBox_NodeId").Text = "x"
+                    shown = ui.Modal(Sub() Driver.Ok(dialog), Sub(open) Assert.Same(dialog, open))
+                    Driver.Find(Of Button)(dialog, "button_Cancel").PerformClick()
+                End Sub)
+        Assert.Equal("数据为空或格式不正确", shown)
+        Assert.Equal(1, ui.Channel().Nodes.Count)
 
         Assert.Null(ui.Menu(ui.Channel().Nodes(0), "删除从站"))
         Assert.Equal(0, ui.Channel().Nodes.Count)
