@@ -85,19 +85,19 @@ Public Class Form_Channel
 
     ''' <summary>
     ''' Only queues the data and posts WM_UPDATE_EVENT_LIST, so controls are filled in DefWndProc on
-    ''' the form's thread. Event 2 is a PDO and event 1 an emergency report, and both return 1. Any
-    ''' other event returns 0.
+    ''' the form's thread. EVENT_RECV_PDO and EVENT_RECV_EMDATA both return 1. Any other event
+    ''' returns 0.
     ''' </summary>
     Function EventCallback(ByVal EventId As UInt32, ByVal pBuf As UInt32, ByVal BufLen As UInt32, ByVal UserData As UInt32) As UInt32
         Select Case EventId
-            Case 2
+            Case EVENT_RECV_PDO
                 Dim pdoInfo As New ZCOMA_PDOINFO
                 Dim pPdo As New IntPtr(pBuf)
                 pdoInfo = Marshal.PtrToStructure(pPdo, GetType(ZCOMA_PDOINFO))
                 m_PdoData.Enqueue(pdoInfo)
                 zcoma_ex.PostMessageA(m_Handle, WM_UPDATE_EVENT_LIST, 0, 0)
                 Return 1
-            Case 1
+            Case EVENT_RECV_EMDATA
                 Dim errInfo As New zcoma_ex.ZCOMA_EMINFO
                 Dim pErr As New IntPtr(pBuf)
                 errInfo = Marshal.PtrToStructure(pErr, GetType(zcoma_ex.ZCOMA_EMINFO))

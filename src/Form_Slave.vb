@@ -14,20 +14,19 @@ Public Class Form_Slave
     Private Sub button_SetNodeState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles button_SetNodeState.Click
         Dim dwStatus As UInteger
         Dim nIndex As Integer = Me.comboBox_NodeState.SelectedIndex
-        ' The index follows the order of comboBox_NodeState's items: SLAVE_START sends 1,
-        ' SLAVE_STOP 2, SLAVE_PRE_OPERATIONAL 128, SLAVE_RESET 129, SLAVE_RESET_CONNECTION 130.
-        ' Reordering the items changes which command is sent.
+        ' The index follows the order of comboBox_NodeState's items, so reordering the items
+        ' changes which command is sent.
         Select Case nIndex
             Case 0
-                dwStatus = 1
+                dwStatus = SLAVE_START
             Case 1
-                dwStatus = 2
+                dwStatus = SLAVE_STOP
             Case 2
-                dwStatus = 128
+                dwStatus = SLAVE_PRE_OPERATIONAL
             Case 3
-                dwStatus = 129
+                dwStatus = SLAVE_RESET
             Case 4
-                dwStatus = 130
+                dwStatus = SLAVE_RESET_CONNECTION
             Case Else
                 MessageBox.Show("请选择需要设置的设备状态", "Error")
                 Exit Sub
@@ -45,15 +44,15 @@ Public Class Form_Slave
         ' Maps the returned value onto the order of comboBox_NodeStatus's items. Any other value
         ' leaves -1, which clears the selection.
         Select Case dwStatus
-            Case 1
+            Case SLAVESTATUS_INIT
                 nIndex = 0
-            Case 4
+            Case SLAVESTATUS_STOP
                 nIndex = 1
-            Case 5
+            Case SLAVESTATUS_WORK
                 nIndex = 2
-            Case 127
+            Case SLAVESTATUS_PREWORK
                 nIndex = 3
-            Case 255
+            Case SLAVESTATUS_DISCONNECT
                 nIndex = 4
         End Select
         Me.comboBox_NodeStatus.SelectedIndex = nIndex
