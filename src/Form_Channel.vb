@@ -1,5 +1,4 @@
 Imports System.Runtime.InteropServices
-Imports System.Net.Sockets
 
 Public Class Form_Channel
     Public Sub New(ByVal channelData As zcoma_ex.ChannelData)
@@ -91,16 +90,12 @@ Public Class Form_Channel
     Function EventCallback(ByVal EventId As UInt32, ByVal pBuf As UInt32, ByVal BufLen As UInt32, ByVal UserData As UInt32) As UInt32
         Select Case EventId
             Case EVENT_RECV_PDO
-                Dim pdoInfo As New ZCOMA_PDOINFO
-                Dim pPdo As New IntPtr(pBuf)
-                pdoInfo = Marshal.PtrToStructure(pPdo, GetType(ZCOMA_PDOINFO))
+                Dim pdoInfo As ZCOMA_PDOINFO = Marshal.PtrToStructure(New IntPtr(pBuf), GetType(ZCOMA_PDOINFO))
                 m_PdoData.Enqueue(pdoInfo)
                 zcoma_ex.PostMessageA(m_Handle, WM_UPDATE_EVENT_LIST, 0, 0)
                 Return 1
             Case EVENT_RECV_EMDATA
-                Dim errInfo As New zcoma_ex.ZCOMA_EMINFO
-                Dim pErr As New IntPtr(pBuf)
-                errInfo = Marshal.PtrToStructure(pErr, GetType(zcoma_ex.ZCOMA_EMINFO))
+                Dim errInfo As zcoma_ex.ZCOMA_EMINFO = Marshal.PtrToStructure(New IntPtr(pBuf), GetType(zcoma_ex.ZCOMA_EMINFO))
                 m_EmData.Enqueue(errInfo)
                 zcoma_ex.PostMessageA(m_Handle, WM_UPDATE_EVENT_LIST, 0, 0)
                 Return 1

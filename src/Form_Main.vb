@@ -166,7 +166,7 @@ Public Class Form_Main
     ''' </summary>
     Private Sub menuOpenDevice_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim treeNodeDevice As TreeNode = treeView_DevList.SelectedNode
-        Dim nodedata As TreeNodeData_Device = CType((treeNodeDevice.Tag), TreeNodeData_Device)
+        Dim nodedata As TreeNodeData_Device = CType(treeNodeDevice.Tag, TreeNodeData_Device)
         Dim treeNodeDevType As TreeNode = treeNodeDevice.Parent
         Dim nodedatatype As TreeNodeData_DevType = CType(treeNodeDevType.Tag, TreeNodeData_DevType)
 
@@ -184,7 +184,7 @@ Public Class Form_Main
 
     Private Sub menuCloseDevice_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim treeNodeDevice As TreeNode = treeView_DevList.SelectedNode
-        Dim nodedata As TreeNodeData_Device = CType((treeNodeDevice.Tag), TreeNodeData_Device)
+        Dim nodedata As TreeNodeData_Device = CType(treeNodeDevice.Tag, TreeNodeData_Device)
         Dim treeNodeDevType As TreeNode = treeNodeDevice.Parent
         Dim nodedatatype As TreeNodeData_DevType = CType(treeNodeDevType.Tag, TreeNodeData_DevType)
 
@@ -520,7 +520,7 @@ Public Class Form_Main
 
                 treeNodeChannel.Nodes.Remove(treeNodeSlave)
 
-                If nodeslave.form_Slave Is Nothing = False Then
+                If Not (nodeslave.form_Slave Is Nothing) Then
                     nodeslave.form_Slave.Close()
                     nodeslave.form_Slave = Nothing
                 End If

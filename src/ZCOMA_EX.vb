@@ -87,16 +87,16 @@ Public Module zcoma_ex
 
         If Not (b_len Mod 3 = 0) Then
 
-            numOfBytes = (CType(b_len, Long) \ 3 + 1)
+            numOfBytes = b_len \ 3 + 1
         Else
 
-            numOfBytes = (CType(b_len, Long) \ 3)
+            numOfBytes = b_len \ 3
         End If
 
         ' Clipping to bufferSize keeps writes within the buffer, provided the array holds at least
         ' bufferSize bytes. Any text beyond that is ignored.
-        If numOfBytes > CType(bufferSize, Long) Then
-            numOfBytes = CType(bufferSize, Long)
+        If numOfBytes > bufferSize Then
+            numOfBytes = bufferSize
         End If
 
         For i = 0 To numOfBytes - 1
