@@ -34,21 +34,21 @@ Public Class Form_Main
 
         Dim DevTypeName As New System.Text.StringBuilder(512)
         DevTypeName.Length = 512
-        Dim index1 As Integer
+        Dim nameIndex As Integer
         ' The section comes back as "key=value" entries, each ending in a zero byte. Characters
         ' are copied into DevTypeName one by one, and the zero that ends an entry is copied before
         ' the test below. That zero ends the entry even when a longer earlier entry left
         ' characters after it. nCharCount - 1 is worked out as Long, so an empty or missing
         ' section runs no iterations.
         For index = 0 To nCharCount - 1
-            DevTypeName.Chars(index1) = Chr(DevTypeList(index))
-            index1 += 1
+            DevTypeName.Chars(nameIndex) = Chr(DevTypeList(index))
+            nameIndex += 1
 
             If DevTypeList(index) = 0 Then
                 Dim nKeyValue As UInt32
                 Dim nChannels As UInt32
 
-                index1 = 0
+                nameIndex = 0
 
                 ' Turning "=" into a zero byte cuts the string passed to the ANSI API at the key
                 ' name. For an entry "Dev1=4" the key "Dev1" is looked up, and its value 4 becomes

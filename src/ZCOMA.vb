@@ -1,11 +1,11 @@
-''' <summary>
-''' The native library calls back through this delegate. A delegate passed to unmanaged code must
-''' stay referenced from managed code for as long as it is registered, or the garbage collector can
-''' reclaim it while the library still calls it.
-''' </summary>
 Public Module zcoma
 
 #Region "/* API data type */"
+    ''' <summary>
+    ''' The native library calls back through this delegate. A delegate passed to unmanaged code
+    ''' must stay referenced from managed code for as long as it is registered, or the garbage
+    ''' collector can reclaim it while the library still calls it.
+    ''' </summary>
     Public Delegate Function LPZCOMA_EVENTCB(ByVal EventId As UInteger, _
         ByVal pBuf As UInteger, ByVal BufLen As UInteger, _
         ByVal UserData As UInteger) _
